@@ -1,0 +1,80 @@
+Option Strict Off
+Option Explicit On
+Module iB_Global
+
+    Public Declare Sub Sleep Lib "kernel32.dll" (ByVal dwMilliseconds As Long)
+
+    Public Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef lpSFlags As Long, ByVal dwReserved As Long) As Long
+    Public Const INTERNET_CONNECTION_LAN As Long = &H2
+    Public Const INTERNET_CONNECTION_MODEM As Long = &H1
+    ''' <summary>
+    ''' Only the call's result counts here; the connection flags it fills in are ignored.
+    ''' </summary>
+    Public Function Online() As Boolean
+        Dim Dwflags As Long
+        Dwflags = 0
+        '    Test for the type of connection available
+        Online = (InternetGetConnectedState(Dwflags, 0) <> 0)
+    End Function
+
+    ' This function returns TRUE if the user is
+    ' connected via LAN.
+    Public Function ViaLAN() As Boolean
+        Dim Dwflags As Long
+        Dim Ret As Long
+        '    Test for the type of connection available
+        Ret = InternetGetConnectedState(Dwflags, 0)
+        ' Reads only the LAN bit, and the call's return value plays no part. ViaLAN and ViaModem
+        ' test separate bits, so both can be true at once.
+        ViaLAN = CBool(Dwflags And INTERNET_CONNECTION_LAN)
+    End Function
+
+    ' This function returns TRUE if the user is
+    ' connected via MODEM.
+    Public Function ViaModem() As Boolean
+        Dim Dwflags As Long
+        Dim Ret As Long
+        '    Test for the type of connection available
+        Ret = InternetGetConnectedState(Dwflags, 0)
+        ViaModem = CBool(Dwflags And INTERNET_CONNECTION_MODEM)
+    End Function
+
+    Public VerRelease As String
+    Public VerMajor As String
+    Public VerMinor As String
+    Public VerBuild As String
+    ''' <summary>
+    ''' Settings path under the chosen root, ending in a backslash. The registry helpers take a
+    ''' parameter of the same name, which hides this constant inside them.
+    ''' </summary>
+    Public Const KeyName As String = "Software\Evleria\iCEBar3\"
+
+    ''' <summary>
+    ''' A WM_NCLBUTTONDOWN with HTCAPTION makes Windows treat the click as one on the title bar.
+    ''' </summary>
+    Public Const WM_NCLBUTTONDOWN As Integer = &HA1
+    Public Const HTCAPTION As Integer = 2
+    Public Declare Sub ReleaseCapture Lib "user32" Alias "ReleaseCapture" ()
+    Public Declare Function ExtractIcon Lib "shell32.dll" Alias "ExtractIconA" (ByVal hInst As IntPtr, ByVal lpszExeFileName As String, ByVal nIconIndex As Long) As IntPtr
+    Public Const WM_DROPFILES As Integer = &H233
+    Public Declare Function ExtractIconEx Lib "shell32.dll" Alias "ExtractIconExA" (ByVal lpszFile As String, ByVal nIconIndex As Integer, ByRef phiconLarge As Integer, ByRef phiconSmall As Integer, ByVal nIcons As Long) As Integer
+    Public Declare Auto Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal s As String) As Integer
+    Public Declare Function SetWindowPos Lib "user32" (ByVal hwnd As Long, ByVal hWndInsertAfter As Long, ByVal X As Long, ByVal Y As Long, ByVal cx As Long, ByVal cy As Long, ByVal wFlags As Long) As Long
+
+    Public Const REG_SZ As Integer = 1               ' Unicode nul terminated string
+    Public Const REG_BINARY As Integer = 3           ' Free form binary
+    Public Const REG_DWORD As Integer = 4            ' 32-bit number
+
+    Public Const ERROR_SUCCESS As Long = 0
+    Public Status As Integer  ' 0 closed, 1 open
+    Public SelectedButton As Integer
+    Public ButtonCnt As Integer ' items LEGACY ?
+
+    Public LastX As Integer
+    Public RolledDown As Boolean
+    Public RollUpDelay As Integer
+    Public RollDnDelay As Integer
+
+    Public LocalVersion As String
+    Public RemoteVersion As String
+End Module
