@@ -62,12 +62,6 @@ Partial Public Class frmApps
     End Sub
 #Region "Drag and drop"
 
-    Private Declare Function DragAcceptFiles Lib "shell32.dll" (ByVal hwnd As IntPtr, ByVal accept As Boolean) As Long
-
-    Private Declare Function DragQueryFile Lib "shell32.dll" (ByVal hdrop As IntPtr, ByVal ifile As Integer, ByVal fname As System.Text.StringBuilder, ByVal fnsize As Integer) As Integer
-
-    Private Declare Sub DragFinish Lib "Shell32.dll" (ByVal hdrop As IntPtr)
-
     Private Function PreFilterMessage(ByRef m As System.Windows.Forms.Message) As Boolean Implements System.Windows.Forms.IMessageFilter.PreFilterMessage
         ' &H233 is WM_DROPFILES. Returning True consumes it, so the list view never sees the drop;
         ' every other message is passed on by returning False.
@@ -104,7 +98,7 @@ Partial Public Class frmApps
             ' Compares the last three characters of the path to decide whether shortcut properties
             ' are read.
             If Mid(file, Len(file) - 2, 3) = "lnk" Then
-                Dim link = New RenveRel.Samples.ShellLink.VB.ShellShortcut(file)
+                Dim link = New MSjogren.Samples.ShellLink.VB.ShellShortcut(file)
                 iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & ButtonCnt, "Caption", link.Description)
                 iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & ButtonCnt, "IconFile", link.IconPath)
                 iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & ButtonCnt, "IconIndex", link.IconIndex.ToString)

@@ -7,15 +7,6 @@ Imports System.Drawing.Imaging
 #Region "Windows 2000"
 Public Class frmEdit
     Implements System.Windows.Forms.IMessageFilter
-#Region "Windows 2000 API"
-
-
-    Private Declare Function DragAcceptFiles Lib "shell32.dll" (ByVal hwnd As IntPtr, ByVal accept As Boolean) As Long
-
-    Private Declare Function DragQueryFile Lib "shell32.dll" (ByVal hdrop As IntPtr, ByVal ifile As Integer, ByVal fname As System.Text.StringBuilder, ByVal fnsize As Integer) As Integer
-
-    Private Declare Sub DragFinish Lib "Shell32.dll" Alias "DragFinish" (ByVal hdrop As IntPtr)
-#End Region
 
     Dim callingForm As frmMain
     Public Sub New(ByVal newCallingForm As frmMain)

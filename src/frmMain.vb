@@ -7,10 +7,6 @@ Imports System.ComponentModel
 Imports System.Text
 Public Class frmMain
    Implements Windows.Forms.IMessageFilter
-   Private Declare Function DragAcceptFiles Lib "shell32.dll" (ByVal hwnd As IntPtr, ByVal accept As Boolean) As Long
-   'Declare Ansi function needed for DragQueryFile due to bug in W9x systems.
-   Private Declare Function DragQueryFile Lib "shell32.dll" Alias "DragQueryFile" (ByVal hdrop As IntPtr, ByVal ifile As Integer, ByVal fname As System.Text.StringBuilder, ByVal fnsize As Integer) As Integer
-   Private Declare Sub DragFinish Lib "Shell32.dll" (ByVal hdrop As IntPtr)
 
    <STAThread()> Public Shared Sub Main()
       System.Windows.Forms.Application.Run(New frmMain())
@@ -107,7 +103,7 @@ Public Class frmMain
       Dim lngRetValue As Long
       If e.Button = Windows.Forms.MouseButtons.Left Then
          CheckXYs()
-         iB_Global.ReleaseCapture()
+         ReleaseCapture()
          'Send the message, and set the return value.
          lngRetValue = SendMessage(Me.Handle, 161, 2, CStr(0))
          ' Str puts a leading space before positive numbers. Configure reads the value back with

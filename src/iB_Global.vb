@@ -2,9 +2,6 @@ Option Strict Off
 Option Explicit On
 Module iB_Global
 
-    Public Declare Sub Sleep Lib "kernel32.dll" (ByVal dwMilliseconds As Long)
-
-    Public Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef lpSFlags As Long, ByVal dwReserved As Long) As Long
     Public Const INTERNET_CONNECTION_LAN As Long = &H2
     Public Const INTERNET_CONNECTION_MODEM As Long = &H1
     ''' <summary>
@@ -54,11 +51,7 @@ Module iB_Global
     ''' </summary>
     Public Const WM_NCLBUTTONDOWN As Integer = &HA1
     Public Const HTCAPTION As Integer = 2
-    Public Declare Sub ReleaseCapture Lib "user32" Alias "ReleaseCapture" ()
-    Public Declare Function ExtractIcon Lib "shell32.dll" Alias "ExtractIconA" (ByVal hInst As IntPtr, ByVal lpszExeFileName As String, ByVal nIconIndex As Long) As IntPtr
     Public Const WM_DROPFILES As Integer = &H233
-    Public Declare Function ExtractIconEx Lib "shell32.dll" Alias "ExtractIconExA" (ByVal lpszFile As String, ByVal nIconIndex As Integer, ByRef phiconLarge As Integer, ByRef phiconSmall As Integer, ByVal nIcons As Long) As Integer
-    Public Declare Auto Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal s As String) As Integer
     Public Declare Function SetWindowPos Lib "user32" (ByVal hwnd As Long, ByVal hWndInsertAfter As Long, ByVal X As Long, ByVal Y As Long, ByVal cx As Long, ByVal cy As Long, ByVal wFlags As Long) As Long
 
     Public Const REG_SZ As Integer = 1               ' Unicode nul terminated string
@@ -77,4 +70,11 @@ Module iB_Global
 
     Public LocalVersion As String
     Public RemoteVersion As String
+
+    ''' <summary>
+    ''' A button's RunMode value; Normal, a normal window, is stored as "0".
+    ''' </summary>
+    Public Enum RunMode
+        Normal = 0
+    End Enum
 End Module

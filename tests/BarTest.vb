@@ -1,0 +1,83 @@
+Imports System.ComponentModel
+Imports System.Reflection
+Imports Microsoft.Win32
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Each test starts from an empty Software\Evleria\iCEBar3 key and removes it after, with every
+''' form it left open closed.
+''' </summary>
+Public MustInherit Class BarTest
+    Implements IDisposable
+
+    Protected Const Root As String = "Software\Evleria\iCEBar3\"
+
+    Protected Sub New()
+        Registry.CurrentUser.DeleteSubKeyTree(Root, False)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            f.Dispose()
+        Next
+        Registry.CurrentUser.DeleteSubKeyTree(Root, False)
+    End Sub
+
+    Protected Shared Sub WriteButton(ByVal number As Integer, ByVal caption As String, ByVal program As String, Optional ByVal parameters As String = "")
+        Using key As RegistryKey = Registry.CurrentUser.CreateSubKey(Root & "Button" & number)
+            key.SetValue("Caption", caption)
+            key.SetValue("Program", program)
+            key.SetValue("Parameters", parameters)
+            key.SetValue("IconFile", "")
+            key.SetValue("IconIndex", "0")
+            key.SetValue("RunMode", "0")
+        End Using
+    End Sub
+
+    Protected Shared Function ReadValue(ByVal subKey As String, ByVal name As String) As String
+        Using key As RegistryKey = Registry.CurrentUser.OpenSubKey(Root & subKey)
+            If key Is Nothing Then Return Nothing
+            Return CStr(key.GetValue(name))
+        End Using
+    End Function
+
+    ''' <summary>Starts the bar as Main does, and lets its Load run.</summary>
+    Protected Shared Function StartBar() As frmMain
+        Dim bar As New frmMain
+        bar.Show()
+        Application.DoEvents()
+        Return bar
+    End Function
+
+    ''' <summary>Closes the first form of type T that opens while the action runs.</summary>
+    Protected Shared Function CloseWhenShown(Of T As Form)(ByVal action As Action) As T
+        Dim shown As T = Nothing
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    shown = Application.OpenForms.OfType(Of T).FirstOrDefault()
+                                    If shown IsNot Nothing Then
+                                        closer.Stop()
+                                        shown.Close()
+                                    End If
+                                End Sub
+        closer.Start()
+        action()
+        closer.Dispose()
+        Return shown
+    End Function
+
+    ''' <summary>The text that a ToolTip shows for the control, found through its MouseEnter handler.</summary>
+    Protected Shared Function ToolTipOf(ByVal c As Control) As String
+        Dim events = CType(GetType(Component).GetProperty("Events", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(c), EventHandlerList)
+        For Each field In GetType(Control).GetFields(BindingFlags.NonPublic Or BindingFlags.Static).Where(Function(x) x.FieldType Is GetType(Object))
+            Dim handlers As [Delegate] = events(field.GetValue(Nothing))
+            If handlers Is Nothing Then Continue For
+            For Each handler In handlers.GetInvocationList()
+                If TypeOf handler.Target Is ToolTip Then Return CType(handler.Target, ToolTip).GetToolTip(c)
+            Next
+        Next
+        Return Nothing
+    End Function
+
+End Class
