@@ -61,7 +61,8 @@ Public Class frmMain
       ' The form stays hidden until ReDrawBar has built the buttons and placed the bar.
       Me.Hide()
       If iBGetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Updates", "0") Then
-         If Not (ViaLAN() Or ViaModem()) Then
+         If ViaLAN() Or ViaModem() Then
+            ChkNewVersion()
          End If
       End If
       ReDrawBar()
@@ -92,6 +93,15 @@ Public Class frmMain
       ButtonMgr.BringToFront()
    End Sub
 
+
+   Private Sub mnuLaunch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLaunch.Click
+      ' Launches the button that the menu was opened on.
+      OptButton_Click(iCEBarMainMenu.SourceControl, e)
+   End Sub
+
+   Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
+      MsgBox(Me.ProductName & " " & Me.ProductVersion, MsgBoxStyle.Information, "About")
+   End Sub
 
    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
       Me.Close()
@@ -407,66 +417,67 @@ Public Class frmMain
    Private Sub mnu100_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu100.Click
       Me.Opacity = 1
       Me.Invalidate()
-      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparancy", "1")
+      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparency", "1")
    End Sub
 
    Private Sub mnu90_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu90.Click
       Me.Opacity = 0.9
       Me.Invalidate()
-      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparancy", "0.9")
+      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparency", "0.9")
    End Sub
 
    Private Sub mnu80_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu80.Click
       Me.Opacity = 0.8
       Me.Invalidate()
-      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparancy", "0.8")
+      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparency", "0.8")
    End Sub
 
    Private Sub mnu10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu10.Click
       Me.Opacity = 0.1
       Me.Invalidate()
-      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparancy", "0.1")
+      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparency", "0.1")
    End Sub
 
    Private Sub mnu70_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu70.Click
       Me.Opacity = 0.7
       Me.Invalidate()
-      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparancy", "0.7")
+      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparency", "0.7")
    End Sub
 
    Private Sub mnu60_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu60.Click
       Me.Opacity = 0.6
       Me.Invalidate()
-      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparancy", "0.6")
+      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparency", "0.6")
    End Sub
 
    Private Sub mnu50_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu50.Click
       Me.Opacity = 0.5
       Me.Invalidate()
-      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparancy", "0.5")
+      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparency", "0.5")
    End Sub
 
    Private Sub mnu40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu40.Click
       Me.Opacity = 0.4
       Me.Invalidate()
-      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparancy", "0.4")
+      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparency", "0.4")
    End Sub
 
    Private Sub mnu30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu30.Click
       Me.Opacity = 0.3
       Me.Invalidate()
-      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparancy", "0.3")
+      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparency", "0.3")
    End Sub
 
    Private Sub mnu20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu20.Click
       Me.Opacity = 0.2
       Me.Invalidate()
-      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparancy", "0.2")
+      iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "Transparency", "0.2")
    End Sub
    Private Sub RollUp()
       Dim I As Integer
       ' Moves up one pixel per step until only HidePix pixels remain. With Top 0, Height 22 and
       ' HidePix 3 that is 20 steps, and RollSpeed 5 blocks the UI thread for about 100 ms.
+      Sleep(RollUpDelay)
       For I = Me.Top To ((Me.Height - (Me.Height * 2)) + Val(iBGetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "HidePix", "3"))) Step -1
          Me.Top = I
          Sleep(iBGetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "RollSpeed", "5"))
@@ -478,6 +489,7 @@ Public Class frmMain
       Dim I As Integer
       ' Moves down one pixel per step until Top reaches 0. If Top is already 0 or more, the loop
       ' body runs at most once.
+      Sleep(RollDnDelay)
       For I = Me.Top To 0
          Me.Top = I
          Sleep(iBGetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "RollSpeed", "5"))

@@ -18,7 +18,7 @@ Public Class StartTests
     <Fact>
     Public Sub FirstStartWritesTwoDefaultButtonsAndOpensTheManager()
         Dim bar As frmMain = Nothing
-        Dim manager = CloseWhenShown(Of frmApps)(Sub() bar = StartBar())
+        Dim manager = CloseWhenShown(Function(f) TypeOf f Is frmApps, Sub() bar = StartBar())
         Assert.NotNull(manager)
         Assert.Equal("explorer.exe", ReadValue("Button1", "Program"))
         Assert.Equal("C:\", ReadValue("Button2", "Program"))
