@@ -272,6 +272,7 @@ Partial Public Class frmApps
         Dim Filename As String = OpenFileDialog1.FileName 'retrieve filename 
     End Sub
     Private Sub cmdDone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDone.Click
+        Me.Close()
         Me.Dispose()
     End Sub
     Public Sub loadApps()
