@@ -14,7 +14,7 @@ Partial Public Class frmApps
     Private DraggedItem As ListViewItem
     Private DroppedItem As ListViewItem
     ''' <summary>
-    ''' The position where a dropped file is inserted, kept up to date by lstApps_DragOver.
+    ''' The position under the mouse in the list, kept up to date by lstApps_DragOver.
     ''' </summary>
     Private FileDropIdx As Integer
 
@@ -65,7 +65,7 @@ Partial Public Class frmApps
     Private Function PreFilterMessage(ByRef m As System.Windows.Forms.Message) As Boolean Implements System.Windows.Forms.IMessageFilter.PreFilterMessage
         ' &H233 is WM_DROPFILES. Returning True consumes it, so the list view never sees the drop;
         ' every other message is passed on by returning False.
-        If m.Msg = &H233 Then
+        If m.Msg = &H233 And m.HWnd = lstApps.Handle Then
             Dim iFile As Integer
             ' An index of -1 asks for the number of dropped files instead of a name.
             Dim iMaxFiles As Integer = DragQueryFile(m.WParam, -1, Nothing, 0)
@@ -87,11 +87,7 @@ Partial Public Class frmApps
     End Function
 
     Private Sub HandleDroppedFiles(ByVal file As String)
-        Dim myForm As frmMain
         If Len(file) > 0 Then
-
-            ' Inserts at FileDropIdx, the position last set by DragOver.
-            ListViewInsertRow(lstApps, FileDropIdx, "", file, "", 1)
 
             ' The new button takes the next number, so its settings go to key Button<ButtonCnt>.
             ButtonCnt = ButtonCnt + 1
@@ -114,8 +110,10 @@ Partial Public Class frmApps
                 iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & ButtonCnt, "Program", file)
                 iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & ButtonCnt, "RunMode", "0")
             End If
-            myForm.makeButton(ButtonCnt)
-            myForm.Dispose()
+            ' The button is added last on the bar that opened the manager, and the list is loaded
+            ' again so that its row stands last too.
+            callingForm.makeButton(ButtonCnt)
+            loadApps()
 
         End If
 
@@ -216,8 +214,11 @@ Partial Public Class frmApps
 #End Region
     Private Sub cmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
         Dim frmNewApp As New frmEdit(callingForm)
+        ' The new button takes the next number after the last.
+        SelectedButton = ButtonCnt + 1
         frmNewApp.lblHeader.Text = "Add Button"
         frmNewApp.ShowDialog()
+        loadApps()
         frmNewApp.BringToFront()
         frmNewApp.TopMost = True
     End Sub
@@ -245,6 +246,7 @@ Partial Public Class frmApps
         frmEditApp.updnIconIndex.Value = SelectedApp.SubItems.Item(4).Text
         frmEditApp.txtIconFile.Text = SelectedApp.SubItems.Item(5).Text
         frmEditApp.ShowDialog()
+        loadApps()
         frmEditApp.BringToFront()
         frmEditApp.TopMost = True
 
@@ -281,6 +283,7 @@ Partial Public Class frmApps
         Dim icon As System.Drawing.Icon
         ' Clear also removes the columns, which is why they are added again on every load.
         lstApps.Clear()
+        imgList.Images.Clear()
         lstApps.Columns.Add("Caption", 100, HorizontalAlignment.Left)
         lstApps.Columns.Add("Launch", 100, HorizontalAlignment.Left)
         lstApps.Columns.Add("Parameters", 100, HorizontalAlignment.Left)
@@ -339,6 +342,10 @@ Partial Public Class frmApps
 
         End While
 
+    End Sub
+
+    Private Sub frmApps_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        Application.RemoveMessageFilter(Me)
     End Sub
 
     Private Sub cmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelete.Click

@@ -28,6 +28,7 @@ Public Class frmEdit
 
     Public Sub HandleDroppedFiles(ByVal file As String)
         If Len(file) > 0 Then
+            txtProgram.Text = file
         End If
     End Sub
 
@@ -46,7 +47,7 @@ Public Class frmEdit
         ' PreFilterMessage sees every message for this thread before it is dispatched. Returning
         ' True swallows the drop so the text box never gets it, and False lets every other message
         ' through.
-        If m.Msg = &H233 Then ' WM_DROPFILES
+        If m.Msg = &H233 And m.HWnd = txtProgram.Handle Then ' WM_DROPFILES
             ' get file vars and convert to string.
             Dim fcount As Integer = DragQueryFile(m.WParam, -1, Nothing, 0)
             For i As Integer = 0 To fcount
@@ -159,6 +160,10 @@ Public Class frmEdit
         Me.callingForm.ReDrawBar()
         Me.Close()
         Me.Dispose()
+    End Sub
+
+    Private Sub frmEdit_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        Application.RemoveMessageFilter(Me)
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click

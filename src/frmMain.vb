@@ -216,7 +216,7 @@ Public Class frmMain
 
    Private Function PreFilterMessage(ByRef m As System.Windows.Forms.Message) As Boolean Implements System.Windows.Forms.IMessageFilter.PreFilterMessage
       ' Handle window messages.  Return True if you processed the message, false to pass to next handler.
-      If m.Msg = &H233 Then    'Handle WM_DROPFILES message.
+      If m.Msg = &H233 And Me.Contains(Control.FromHandle(m.HWnd)) Then    'Handle WM_DROPFILES message on the bar's buttons.
          Dim sb As System.Text.StringBuilder
          Dim i As Integer
          Dim iFilesDropped As Integer

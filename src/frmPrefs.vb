@@ -73,7 +73,7 @@ Public Class frmPrefs
         If chkStartup.Checked Then
             iBSetRegKey(LocalMachine, "SOFTWARE\Microsoft\Windows\CurrentVersion\Run", "iCEBar", Application.ExecutablePath)
         Else
-            iBDeleteRegKey(LocalMachine, "SOFTWARE\Microsoft\Windows\CurrentVersion\Run\iCEBar")
+            LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run").DeleteValue("iCEBar", False)
         End If
         Me.Dispose()
     End Sub

@@ -1,5 +1,6 @@
 Imports System.ComponentModel
 Imports System.Reflection
+Imports System.Runtime.InteropServices
 Imports Microsoft.Win32
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -19,6 +20,7 @@ Public MustInherit Class BarTest
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            f.Close()
             f.Dispose()
         Next
         Registry.CurrentUser.DeleteSubKeyTree(Root, False)
@@ -56,21 +58,77 @@ Public MustInherit Class BarTest
         Return bar
     End Function
 
-    ''' <summary>Closes the first form that matches and opens while the action runs.</summary>
-    Protected Shared Function CloseWhenShown(ByVal match As Func(Of Form, Boolean), ByVal action As Action) As Form
+    ''' <summary>Answers the first form that matches, once it opens while the action runs.</summary>
+    Protected Shared Function WhenShown(ByVal match As Func(Of Form, Boolean), ByVal answer As Action(Of Form), ByVal action As Action) As Form
         Dim shown As Form = Nothing
-        Dim closer As New Timer With {.Interval = 50}
-        AddHandler closer.Tick, Sub()
-                                    shown = Application.OpenForms.Cast(Of Form).FirstOrDefault(match)
-                                    If shown IsNot Nothing Then
-                                        closer.Stop()
-                                        shown.Close()
-                                    End If
-                                End Sub
-        closer.Start()
+        Dim watcher As New Timer With {.Interval = 50}
+        AddHandler watcher.Tick, Sub()
+                                     shown = Application.OpenForms.Cast(Of Form).FirstOrDefault(match)
+                                     If shown IsNot Nothing Then
+                                         watcher.Stop()
+                                         answer(shown)
+                                     End If
+                                 End Sub
+        watcher.Start()
         action()
-        closer.Dispose()
+        watcher.Dispose()
         Return shown
+    End Function
+
+    Protected Shared Function CloseWhenShown(ByVal match As Func(Of Form, Boolean), ByVal action As Action) As Form
+        Return WhenShown(match, Sub(f) f.Close(), action)
+    End Function
+
+    ''' <summary>Opens the Button Manager on the bar, as its menu item does.</summary>
+    Protected Shared Function OpenManager(ByVal bar As frmMain) As frmApps
+        Dim manager As New frmApps(bar)
+        manager.Show()
+        Application.DoEvents()
+        Return manager
+    End Function
+
+    ''' <summary>
+    ''' Drops the files on the control as the Windows shell does: WM_DROPFILES with a DROPFILES
+    ''' block of wide names, handed to the application's message filters as the message loop does.
+    ''' </summary>
+    Protected Shared Function Drop(ByVal target As Control, ByVal ParamArray files() As String) As Boolean
+        Dim names = Text.Encoding.Unicode.GetBytes(String.Join(vbNullChar, files) & vbNullChar & vbNullChar)
+        Dim block = Marshal.AllocHGlobal(20 + names.Length)
+        Marshal.Copy(BitConverter.GetBytes(20), 0, block, 4)
+        Marshal.Copy(New Byte(11) {}, 0, block + 4, 12)
+        Marshal.Copy(BitConverter.GetBytes(1), 0, block + 16, 4)
+        Marshal.Copy(names, 0, block + 20, names.Length)
+        Dim m = Message.Create(target.Handle, &H233, block, IntPtr.Zero)
+        Return Application.FilterMessage(m)
+    End Function
+
+    ''' <summary>Writes a .lnk file in the Shell Link format, with a local base path and wide strings.</summary>
+    Protected Shared Function WriteShortcut(ByVal target As String, ByVal arguments As String, ByVal description As String, ByVal iconPath As String, ByVal iconIndex As Integer, ByVal showCommand As Integer) As String
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName() & ".lnk")
+        Dim basePath = Text.Encoding.Default.GetBytes(target & vbNullChar)
+        Using writer As New IO.BinaryWriter(IO.File.Create(path))
+            writer.Write(&H4C)
+            writer.Write(New Guid("00021401-0000-0000-C000-000000000046").ToByteArray())
+            ' HasLinkInfo, HasName, HasArguments, HasIconLocation, IsUnicode.
+            writer.Write(&H2 Or &H4 Or &H20 Or &H40 Or &H80)
+            writer.Write(New Byte(31) {})
+            writer.Write(iconIndex)
+            writer.Write(showCommand)
+            writer.Write(New Byte(11) {})
+            ' LinkInfo: a 28-byte header, a 17-byte VolumeID with an empty label, the base path and
+            ' an empty suffix.
+            For Each value In {28 + 17 + basePath.Length + 1, 28, 1, 28, 28 + 17, 0, 28 + 17 + basePath.Length, 17, 3, 0, 16}
+                writer.Write(value)
+            Next
+            writer.Write(CByte(0))
+            writer.Write(basePath)
+            writer.Write(CByte(0))
+            For Each value In {description, arguments, iconPath}
+                writer.Write(CUShort(value.Length))
+                writer.Write(Text.Encoding.Unicode.GetBytes(value))
+            Next
+        End Using
+        Return path
     End Function
 
     ''' <summary>Runs the message loop for a while.</summary>
