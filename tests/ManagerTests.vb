@@ -95,6 +95,7 @@ Public Class ManagerTests
         Assert.Equal({"True", "/bin/true", "x"}, {ReadValue("Button1", "Caption"), ReadValue("Button1", "Program"), ReadValue("Button1", "Parameters")})
         Assert.Equal({"Editor", "/bin/ed", ""}, {ReadValue("Button3", "Caption"), ReadValue("Button3", "Program"), ReadValue("Button3", "Parameters")})
         Assert.Equal({"True", "Shell", "Editor"}, list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        Assert.Equal({"True", "/bin/true", "x", "0", "0", ""}, Row(manager, 0))
     End Sub
 
 End Class
