@@ -154,7 +154,8 @@ Public MustInherit Class BarTest
     Protected Shared Function ArgumentsOf(ByVal script As String) As String
         Dim watch = Stopwatch.StartNew()
         While watch.ElapsedMilliseconds < 10000
-            If IO.File.Exists(script & ".args") AndAlso IO.File.ReadAllText(script & ".args").Length > 0 Then Return IO.File.ReadAllText(script & ".args").Trim()
+            Dim written = If(IO.File.Exists(script & ".args"), IO.File.ReadAllText(script & ".args"), "")
+            If written.Length > 0 Then Return written.Trim()
             Threading.Thread.Sleep(50)
         End While
         Return Nothing

@@ -7,12 +7,16 @@ Public Class ManagerTests
         Return manager.lstApps.Items(index).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray()
     End Function
 
+    Private Shared Function YesButton(ByVal f As Form) As Button
+        Return f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
+    End Function
+
     Private Shared Function IsYesNoBox(ByVal f As Form) As Boolean
-        Return f.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Yes")
+        Return YesButton(f) IsNot Nothing
     End Function
 
     Private Shared Sub AnswerYes(ByVal box As Form)
-        box.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()
+        YesButton(box).PerformClick()
     End Sub
 
     <Fact>
