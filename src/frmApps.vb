@@ -258,8 +258,14 @@ Partial Public Class frmApps
         If ret = vbYes Then
             Dim x As ListViewItem
             x = lstApps.FocusedItem
-            ' Only this button's key is removed; the numbers of later keys stay as they are.
+            ' This button's key is removed, then each later button moves down one number, so row index + 1 stays its number.
             iBDeleteRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & (x.Index + 1))
+            For n As Integer = x.Index + 2 To lstApps.Items.Count
+                For Each v As String In {"Caption", "IconFile", "IconIndex", "Parameters", "Program", "RunMode"}
+                    iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & (n - 1), v, iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & n, v))
+                Next
+                iBDeleteRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & n)
+            Next
             lstApps.Items.Remove(lstApps.Items.Item(x.Index))
             x = Nothing
             callingForm.ReDrawBar()

@@ -75,14 +75,17 @@ Public Class ManagerTests
     Public Sub DeleteRemovesTheKeyAndRedrawsTheBar()
         WriteButton(1, "Editor", "/bin/ed")
         WriteButton(2, "Shell", "/bin/sh")
+        WriteButton(3, "True", "/bin/true", "x")
         Dim bar = StartBar()
         Dim manager = OpenManager(bar)
         manager.lstApps.Items(1).Focused = True
         Dim box = WhenShown(AddressOf IsYesNoBox, AddressOf AnswerYes, Sub() manager.cmdDelete.PerformClick())
         Assert.NotNull(box)
-        Assert.Null(ReadValue("Button2", "Program"))
-        Assert.Null(bar.Controls("Button2"))
-        Assert.Equal(1, manager.lstApps.Items.Count)
+        Assert.Equal({"True", "/bin/true", "x"}, {ReadValue("Button2", "Caption"), ReadValue("Button2", "Program"), ReadValue("Button2", "Parameters")})
+        Assert.Null(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Root & "Button3"))
+        Assert.Equal({"Editor", "True"}, {ToolTipOf(bar.Controls("Button1")), ToolTipOf(bar.Controls("Button2"))})
+        Assert.Null(bar.Controls("Button3"))
+        Assert.Equal({"Editor", "True"}, manager.lstApps.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
     End Sub
 
     <Fact>
