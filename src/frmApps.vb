@@ -230,6 +230,7 @@ Partial Public Class frmApps
         EditApp()
     End Sub
     Public Sub EditApp()
+        If lstApps.FocusedItem Is Nothing Then Exit Sub
 
         Dim SelectedApp As ListViewItem
         Dim frmEditApp As New frmEdit(callingForm)
@@ -253,6 +254,7 @@ Partial Public Class frmApps
     End Sub
 
     Public Sub DeleteApp()
+        If lstApps.FocusedItem Is Nothing Then Exit Sub
         ' 36 is vbYesNo (4) plus vbQuestion (32).
         Dim ret As String = MsgBox("Delete this button?", 36, "Delete")
         If ret = vbYes Then
@@ -330,10 +332,13 @@ Partial Public Class frmApps
                     Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Bmp)
                     g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
                     g.DrawImage(icon.ToBitmap(), 0, 0, Bmp.Width, Bmp.Height)
+                    g.Dispose()
                     imgList.Images.Add(Bmp)
                 Catch ex As Exception
 
+                    ' With no icon the row is added without an image, and appCtr stays as it is.
                     ListViewMakeRow(lstApps, theCaption, -1, theProgram, theParams, theRunMode, theRunIndex, theIconFile)
+                    Continue While
 
                 End Try
 

@@ -37,8 +37,8 @@ Public Class frmEdit
         Dim OFD As System.Windows.Forms.OpenFileDialog
         Dim tmpFile As String
         OFD = New System.Windows.Forms.OpenFileDialog()
-        ' The dialog result is ignored; on cancel FileName is empty and the text box is cleared.
-        OFD.ShowDialog()
+        ' On cancel the text box keeps its program.
+        If OFD.ShowDialog() <> DialogResult.OK Then Exit Sub
         tmpFile = OFD.FileName
         txtProgram.Text = tmpFile
     End Sub
@@ -102,6 +102,7 @@ Public Class frmEdit
                 gp.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
 
                 gp.DrawImage(sIcon.ToBitmap(), 0, 0, bmp.Width, bmp.Height)
+                gp.Dispose()
                 Me.picIcon.Image = bmp
             Catch exp As System.Exception
                 MsgBox("Error: """ & exp.Message & """", MsgBoxStyle.Critical, "Icon Selector")
@@ -111,8 +112,8 @@ Public Class frmEdit
     End Sub
 
     Private Sub updnIconIndex_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles updnIconIndex.ValueChanged
-        ' Only .exe files are previewed here, while Load also previews .dll files.
-        If Me.txtProgram.Text.ToLower.EndsWith(".exe") = True Then
+        ' As in Load, .exe and .dll files are previewed.
+        If Me.txtProgram.Text.ToLower.EndsWith(".exe") = True Or Me.txtProgram.Text.ToLower.EndsWith(".dll") = True Then
             Dim strExecutable As String = Me.txtProgram.Text
             Dim iconCount = ExtractIconEx(strExecutable, -1, 0, 0, 0)
             ' Icon indices run from 0 to count - 1, and the spinner's Maximum equals the count, so
@@ -127,6 +128,8 @@ Public Class frmEdit
                     gp.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
 
                     gp.DrawImage(sIcon.ToBitmap(), 0, 0, bmp.Width, bmp.Height)
+                    gp.Dispose()
+                    If Me.picIcon.Image IsNot Nothing Then Me.picIcon.Image.Dispose()
                     Me.picIcon.Image = bmp
                 Catch exp As System.Exception
                     MsgBox("Error: """ & exp.Message & """", MsgBoxStyle.Critical, "Icon Selector")
@@ -140,7 +143,7 @@ Public Class frmEdit
         Dim OFD As System.Windows.Forms.OpenFileDialog
         Dim tmpFile As String
         OFD = New System.Windows.Forms.OpenFileDialog()
-        OFD.ShowDialog()
+        If OFD.ShowDialog() <> DialogResult.OK Then Exit Sub
         tmpFile = OFD.FileName
         txtIconFile.Text = tmpFile
     End Sub

@@ -28,8 +28,10 @@ Public Class frmMain
       Dim oStreamReader As System.IO.StreamReader
       Try
          oStream = oResponse.OpenRead(URL)
-         oStreamReader = New System.IO.StreamReader(oStream, System.Text.Encoding.UTF7, False)
-         Return oStreamReader.ReadToEnd
+         oStreamReader = New System.IO.StreamReader(oStream, System.Text.Encoding.UTF8, False)
+         GetPageHTTP = oStreamReader.ReadToEnd
+         ' Closing the reader also closes the stream and its connection.
+         oStreamReader.Close()
       Catch ex As Exception
          ' Any failure returns an empty string. Split then yields one element, and ChkNewVersion
          ' changes nothing.
@@ -43,11 +45,11 @@ Public Class frmMain
       ' The reply is expected as "version|upgrade URL|patch URL", where the version has four
       ' dot-separated parts.
       UpdateArray = Split(Trim(GetPageHTTP(iBGetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "URL", ""))), "|")
-      If UBound(UpdateArray) > 0 Then
+      If UBound(UpdateArray) > 1 Then
          VersionArray = Split(UpdateArray(0), ".")
          iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "UpgradeURL", UpdateArray(1))
          iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "PatchURL", UpdateArray(2))
-         If UBound(VersionArray) > 0 Then
+         If UBound(VersionArray) > 2 Then
             VerRelease = VersionArray(0)
             VerMajor = VersionArray(1)
             VerMinor = VersionArray(2)
@@ -81,7 +83,12 @@ Public Class frmMain
       ' output is not redirected.
       newProc.StartInfo.UseShellExecute = True
       newProc.StartInfo.RedirectStandardOutput = False
-      newProc.Start()
+      ' A missing or empty program is reported, and the bar stays.
+      Try
+         newProc.Start()
+      Catch ex As Exception
+         MsgBox("Error: """ & ex.Message & """", MsgBoxStyle.Critical, "Launch")
+      End Try
       ButtonName = Nothing
    End Sub
 
@@ -331,6 +338,7 @@ Public Class frmMain
          sIconBitmapGraphics.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
          'Draw the buttonImage using the graphics object.
          sIconBitmapGraphics.DrawImage(sIconFile.ToBitmap, 0, 0, sIconBitmap.Width, sIconBitmap.Height)
+         sIconBitmapGraphics.Dispose()
          'Assign the bitmap to the buttons Image property.
          newButton.Image = sIconBitmap
          newButton.ImageAlign = ContentAlignment.BottomRight
@@ -400,11 +408,11 @@ Public Class frmMain
       Me.Width = Me.GrabBar.Width
       Me.Height = Me.GrabBar.Height
       Dim Cn As Integer
-      ' This walks backwards so removing a control does not shift the index of controls still to
+      ' This walks backwards so disposing a control does not shift the index of controls still to
       ' be checked. GrabBar and OptButton are kept because their names do not start with "Button".
       For Cn = Me.Controls.Count To 1 Step -1
          If Me.Controls(Cn - 1).Name.StartsWith("Button") Then
-            Me.Controls.Remove(Me.Controls(Cn - 1))
+            Me.Controls(Cn - 1).Dispose()
          End If
       Next
       DrawBar()

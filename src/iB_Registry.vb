@@ -2,14 +2,14 @@ Imports Microsoft.Win32
 Module iB_Registry
 
     ''' <summary>
-    ''' Returns Def on any failure, with no message; a missing subkey or value makes the next call
-    ''' throw.
+    ''' Returns Def on any failure, with no message; a missing subkey makes the next call throw, and
+    ''' a missing value gives Def.
     ''' </summary>
     Public Function iBGetRegKey(ByVal Type As RegistryKey, ByVal SubKey As String, ByVal KeyName As String, Optional ByVal Def As String = "") As String
         Dim Key As RegistryKey
         Try
             Key = Type.OpenSubKey(SubKey)
-            iBGetRegKey = Key.GetValue(KeyName).ToString
+            iBGetRegKey = Key.GetValue(KeyName, Def).ToString
             Key.Close()
             Key = Nothing
         Catch ex As Exception
@@ -45,9 +45,9 @@ Module iB_Registry
             Key = Nothing
             iBSetRegKey = True
         Catch ex As Exception
-            ' An empty or missing value is taken as a missing subkey: create it and retry. If
+            ' A subkey that could not be opened is taken as missing: create it and retry. If
             ' creation fails, only iBCreateRegKey's message shows.
-            If iBGetRegKey(Type, SubKey, KeyName, "") = "" Then
+            If Key Is Nothing Then
                 If iBCreateRegKey(Type, SubKey) Then
                     iBSetRegKey = iBSetRegKey(Type, SubKey, KeyName, KeyValue)
                 End If
@@ -55,6 +55,7 @@ Module iB_Registry
             Else
                 MsgBox("Error: " & (Type.ToString) & """" & ex.Message & """" & vbLf & vbCr & SubKey & "\" & KeyName, MsgBoxStyle.Critical, "Registry Client::iBSetRegKey")
                 iBSetRegKey = False
+                Key.Close()
                 Key = Nothing
             End If
         End Try

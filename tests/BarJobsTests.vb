@@ -14,6 +14,15 @@ Public Class BarJobsTests
     End Sub
 
     <Fact>
+    Public Sub ClickingAButtonWhoseProgramIsGoneShowsAnErrorAndTheBarStays()
+        WriteButton(1, "Gone", "/nonexistent/program")
+        Dim bar = StartBar()
+        Dim box = CloseWhenShown(Function(f) f.Text = "Launch", Sub() CType(bar.Controls("Button1"), Button).PerformClick())
+        Assert.NotNull(box)
+        Assert.True(bar.Visible)
+    End Sub
+
+    <Fact>
     Public Sub LaunchFromTheMenuStartsTheButtonItWasOpenedOn()
         Dim first = WriteArgumentsScript(), second = WriteArgumentsScript()
         WriteButton(1, "First", first, "1")

@@ -17,6 +17,20 @@ Public Class EditorAndPreferencesTests
         Assert.Equal("Shell", ReadValue("Button1", "Caption"))
     End Sub
 
+    <Fact>
+    Public Sub CancelledFileDialogsKeepTheProgramAndTheIconFile()
+        WriteButton(1, "Shell", "/bin/sh")
+        Dim editor As New frmEdit(StartBar())
+        editor.Show()
+        editor.txtProgram.Text = "/bin/sh"
+        editor.txtIconFile.Text = "/usr/share/icons/sh.ico"
+        For Each chooser In {editor.cmdFile, editor.cmdIcon}
+            Assert.NotNull(CloseWhenShown(Function(f) TypeOf f IsNot frmMain And TypeOf f IsNot frmEdit, Sub() chooser.PerformClick()))
+        Next
+        Assert.Equal("/bin/sh", editor.txtProgram.Text)
+        Assert.Equal("/usr/share/icons/sh.ico", editor.txtIconFile.Text)
+    End Sub
+
     Private Shared Function RunEntry() As Object
         Using run = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
             Return run?.GetValue("iCEBar")

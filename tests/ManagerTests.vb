@@ -89,6 +89,19 @@ Public Class ManagerTests
     End Sub
 
     <Fact>
+    Public Sub EditAndDeleteWithNoFocusedRowDoNothing()
+        WriteButton(1, "Editor", "/bin/ed")
+        Dim manager = OpenManager(StartBar())
+        ' Deleting the last button makes the bar write the first start's buttons and open a second
+        ' manager; once that is closed, this manager's list is empty.
+        WhenShown(AddressOf IsYesNoBox, AddressOf AnswerYes, Sub() CloseWhenShown(Function(f) TypeOf f Is frmApps And f IsNot manager, Sub() manager.cmdDelete.PerformClick()))
+        Assert.Null(manager.lstApps.FocusedItem)
+        Assert.Null(CloseWhenShown(Function(f) TypeOf f IsNot frmMain And TypeOf f IsNot frmApps, Sub() manager.cmdEdit.PerformClick()))
+        Assert.Null(WhenShown(AddressOf IsYesNoBox, AddressOf AnswerYes, Sub() manager.cmdDelete.PerformClick()))
+        Assert.Equal("explorer.exe", ReadValue("Button1", "Program"))
+    End Sub
+
+    <Fact>
     Public Sub DraggingARowOntoAnotherSwapsTheTwoButtons()
         WriteButton(1, "Editor", "/bin/ed")
         WriteButton(2, "Shell", "/bin/sh")
