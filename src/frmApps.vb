@@ -260,7 +260,8 @@ Partial Public Class frmApps
         If ret = vbYes Then
             Dim x As ListViewItem
             x = lstApps.FocusedItem
-            ' This button's key is removed, then each later button moves down one number, so row index + 1 stays its number.
+            ' This button's key is removed, then each later button moves down one number, so row
+            ' index + 1 stays its number.
             iBDeleteRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & (x.Index + 1))
             For n As Integer = x.Index + 2 To lstApps.Items.Count
                 For Each v As String In {"Caption", "IconFile", "IconIndex", "Parameters", "Program", "RunMode"}
