@@ -63,9 +63,9 @@ Partial Public Class frmApps
 #Region "Drag and drop"
 
     Private Function PreFilterMessage(ByRef m As System.Windows.Forms.Message) As Boolean Implements System.Windows.Forms.IMessageFilter.PreFilterMessage
-        ' &H233 is WM_DROPFILES. Returning True consumes it, so the list view never sees the drop;
-        ' every other message is passed on by returning False.
-        If m.Msg = &H233 And m.HWnd = lstApps.Handle Then
+        ' Returning True consumes WM_DROPFILES, so the list view never sees the drop; every other
+        ' message is passed on by returning False.
+        If m.Msg = WM_DROPFILES And m.HWnd = lstApps.Handle Then
             Dim iFile As Integer
             ' An index of -1 asks for the number of dropped files instead of a name.
             Dim iMaxFiles As Integer = DragQueryFile(m.WParam, -1, Nothing, 0)
@@ -255,8 +255,7 @@ Partial Public Class frmApps
 
     Public Sub DeleteApp()
         If lstApps.FocusedItem Is Nothing Then Exit Sub
-        ' 36 is vbYesNo (4) plus vbQuestion (32).
-        Dim ret As String = MsgBox("Delete this button?", 36, "Delete")
+        Dim ret As MsgBoxResult = MsgBox("Delete this button?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete")
         If ret = vbYes Then
             Dim x As ListViewItem
             x = lstApps.FocusedItem

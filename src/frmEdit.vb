@@ -47,7 +47,7 @@ Public Class frmEdit
         ' PreFilterMessage sees every message for this thread before it is dispatched. Returning
         ' True swallows the drop so the text box never gets it, and False lets every other message
         ' through.
-        If m.Msg = &H233 And m.HWnd = txtProgram.Handle Then ' WM_DROPFILES
+        If m.Msg = WM_DROPFILES And m.HWnd = txtProgram.Handle Then
             ' get file vars and convert to string.
             Dim fcount As Integer = DragQueryFile(m.WParam, -1, Nothing, 0)
             For i As Integer = 0 To fcount

@@ -122,7 +122,7 @@ Public Class frmMain
          CheckXYs()
          ReleaseCapture()
          'Send the message, and set the return value.
-         lngRetValue = SendMessage(Me.Handle, 161, 2, CStr(0))
+         lngRetValue = SendMessage(Me.Handle, WM_NCLBUTTONDOWN, HTCAPTION, CStr(0))
          ' Str puts a leading space before positive numbers. Configure reads the value back with
          ' Val, which ignores it.
          iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "HLocTop", Str(Me.Left))
@@ -223,7 +223,7 @@ Public Class frmMain
 
    Private Function PreFilterMessage(ByRef m As System.Windows.Forms.Message) As Boolean Implements System.Windows.Forms.IMessageFilter.PreFilterMessage
       ' Handle window messages.  Return True if you processed the message, false to pass to next handler.
-      If m.Msg = &H233 And Me.Contains(Control.FromHandle(m.HWnd)) Then    'Handle WM_DROPFILES message on the bar's buttons.
+      If m.Msg = WM_DROPFILES And Me.Contains(Control.FromHandle(m.HWnd)) Then    'Handle WM_DROPFILES message on the bar's buttons.
          Dim sb As System.Text.StringBuilder
          Dim i As Integer
          Dim iFilesDropped As Integer
