@@ -155,50 +155,50 @@ Partial Public Class frmApps
             lstApps.Items.Remove(DraggedItem)
             lstApps.Items.Remove(DroppedItem)
 
+            Dim DraggedCaption As String
+            Dim DraggedIconFile As String
+            Dim DraggedIconIndex As String
+            Dim DraggedParameters As String
+            Dim DraggedProgram As String
+            Dim DraggedRunMode As String
             Dim DroppedCaption As String
             Dim DroppedIconFile As String
             Dim DroppedIconIndex As String
             Dim DroppedParameters As String
             Dim DroppedProgram As String
             Dim DroppedRunMode As String
-            Dim DrappedCaption As String
-            Dim DrappedIconFile As String
-            Dim DrappedIconIndex As String
-            Dim DrappedParameters As String
-            Dim DrappedProgram As String
-            Dim DrappedRunMode As String
 
-            ' Dropped* holds the dragged button's values and Drapped* the target's. All twelve are
-            ' read before any write, so neither key is overwritten before it is copied.
-            DroppedCaption = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Caption", "")
-            DroppedIconFile = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "IconFile", "")
-            DroppedIconIndex = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "IconIndex", "0")
-            DroppedParameters = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Parameters", "")
-            DroppedProgram = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Program", "")
-            DroppedRunMode = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "RunMode", "0")
+            ' All twelve values are read before any write, so neither key is overwritten before it
+            ' is copied.
+            DraggedCaption = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Caption", "")
+            DraggedIconFile = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "IconFile", "")
+            DraggedIconIndex = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "IconIndex", "0")
+            DraggedParameters = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Parameters", "")
+            DraggedProgram = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Program", "")
+            DraggedRunMode = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "RunMode", "0")
 
-            DrappedCaption = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Caption", "")
-            DrappedIconFile = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "IconFile", "")
-            DrappedIconIndex = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "IconIndex", "0")
-            DrappedParameters = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Parameters", "")
-            DrappedProgram = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Program", "")
-            DrappedRunMode = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "RunMode", "0")
+            DroppedCaption = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Caption", "")
+            DroppedIconFile = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "IconFile", "")
+            DroppedIconIndex = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "IconIndex", "0")
+            DroppedParameters = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Parameters", "")
+            DroppedProgram = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Program", "")
+            DroppedRunMode = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "RunMode", "0")
 
 
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Caption", DroppedCaption)
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "IconFile", DroppedIconFile)
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "IconIndex", DroppedIconIndex)
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Parameters", DroppedParameters)
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Program", DroppedProgram)
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "RunMode", DroppedRunMode)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Caption", DraggedCaption)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "IconFile", DraggedIconFile)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "IconIndex", DraggedIconIndex)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Parameters", DraggedParameters)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "Program", DraggedProgram)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DroppedButtonCnt, "RunMode", DraggedRunMode)
 
 
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Caption", DrappedCaption)
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "IconFile", DrappedIconFile)
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "IconIndex", DrappedIconIndex)
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Parameters", DrappedParameters)
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Program", DrappedProgram)
-            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "RunMode", DrappedRunMode)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Caption", DroppedCaption)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "IconFile", DroppedIconFile)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "IconIndex", DroppedIconIndex)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Parameters", DroppedParameters)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "Program", DroppedProgram)
+            iBSetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & DraggedButtonCnt, "RunMode", DroppedRunMode)
             ' The bar is redrawn only after both keys have been rewritten.
             callingForm.ReDrawBar()
 
@@ -315,7 +315,7 @@ Partial Public Class frmApps
             Dim theProgram = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & ctr, "Program", "")
             Dim theParams = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & ctr, "Parameters", "")
             Dim theRunMode = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & ctr, "RunMode", "")
-            Dim theRunIndex = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & ctr, "IconIndex", "")
+            Dim theIconIndex = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & ctr, "IconIndex", "")
 
             Dim theIconFile = iBGetRegKey(Registry.CurrentUser, "Software\Evleria\iCEBar3\Button" & ctr, "IconFile", "")
             ctr = ctr + 1
@@ -324,7 +324,7 @@ Partial Public Class frmApps
             ' image.
             If theProgram.ToLower.EndsWith(".exe") Then
                 Dim iPath As String = theProgram.ToString
-                Dim IdxVal As Integer = CInt(theRunIndex)
+                Dim IdxVal As Integer = CInt(theIconIndex)
                 Try
                     icon = System.Drawing.Icon.FromHandle(ExtractIcon(Me.Handle, iPath, IdxVal))
                     ' The icon is redrawn at 16x16 to match imgList.ImageSize.
@@ -337,18 +337,18 @@ Partial Public Class frmApps
                 Catch ex As Exception
 
                     ' With no icon the row is added without an image, and appCtr stays as it is.
-                    ListViewMakeRow(lstApps, theCaption, -1, theProgram, theParams, theRunMode, theRunIndex, theIconFile)
+                    ListViewMakeRow(lstApps, theCaption, -1, theProgram, theParams, theRunMode, theIconIndex, theIconFile)
                     Continue While
 
                 End Try
 
                 ' appCtr counts the images added so far, so each .exe row's ImageIndex points at
                 ' its own bitmap.
-                ListViewMakeRow(lstApps, theCaption, appCtr, theProgram, theParams, theRunMode, theRunIndex, theIconFile)
+                ListViewMakeRow(lstApps, theCaption, appCtr, theProgram, theParams, theRunMode, theIconIndex, theIconFile)
 
                 appCtr = appCtr + 1
             Else
-                ListViewMakeRow(lstApps, theCaption, -1, theProgram, theParams, theRunMode, theRunIndex, theIconFile)
+                ListViewMakeRow(lstApps, theCaption, -1, theProgram, theParams, theRunMode, theIconIndex, theIconFile)
             End If
 
         End While

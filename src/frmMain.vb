@@ -276,7 +276,7 @@ Public Class frmMain
 
    Public Sub makeButton(ByVal Cnt As Integer)
       Dim newButton As System.Windows.Forms.Button
-      Dim sIconFile As Icon
+      Dim sIcon As Icon
       Dim sIconName As String
       Dim sIconNum As String
       Dim lBuiltinIcon As Boolean
@@ -329,7 +329,7 @@ Public Class frmMain
       If sIconName = "" Then
          'Empty Icon File = Ignore so No Image Set :)
       Else
-         sIconFile = Icon.FromHandle(ExtractIcon(Me.Handle, sIconName, sIconNum))
+         sIcon = Icon.FromHandle(ExtractIcon(Me.Handle, sIconName, sIconNum))
          'Create a 16x16 bitmap.
          Dim sIconBitmap As New Bitmap(16, 16, Imaging.PixelFormat.Format32bppArgb)
          'Create a graphics object for the bitmap.
@@ -337,7 +337,7 @@ Public Class frmMain
          'Set the interpolation mode to high quality bicubic.
          sIconBitmapGraphics.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
          'Draw the buttonImage using the graphics object.
-         sIconBitmapGraphics.DrawImage(sIconFile.ToBitmap, 0, 0, sIconBitmap.Width, sIconBitmap.Height)
+         sIconBitmapGraphics.DrawImage(sIcon.ToBitmap, 0, 0, sIconBitmap.Width, sIconBitmap.Height)
          sIconBitmapGraphics.Dispose()
          'Assign the bitmap to the buttons Image property.
          newButton.Image = sIconBitmap
@@ -373,7 +373,7 @@ Public Class frmMain
       Me.Width += newButton.Width
       newToolTip = Nothing
       newButton = Nothing
-      sIconFile = Nothing
+      sIcon = Nothing
       sIconNum = Nothing
       sIconName = Nothing
       sRegProgram = Nothing
