@@ -323,10 +323,9 @@ Partial Public Class frmApps
             ' Icons are extracted only for .exe programs; any other program gets a row with no
             ' image.
             If theProgram.ToLower.EndsWith(".exe") Then
-                Dim iPath As String = theProgram.ToString
                 Dim IdxVal As Integer = CInt(theIconIndex)
                 Try
-                    icon = System.Drawing.Icon.FromHandle(ExtractIcon(Me.Handle, iPath, IdxVal))
+                    icon = System.Drawing.Icon.FromHandle(ExtractIcon(Me.Handle, theProgram, IdxVal))
                     ' The icon is redrawn at 16x16 to match imgList.ImageSize.
                     Dim Bmp As New System.Drawing.Bitmap(16, 16, Imaging.PixelFormat.Format32bppArgb)
                     Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Bmp)

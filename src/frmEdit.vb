@@ -35,12 +35,10 @@ Public Class frmEdit
     Private Sub cmdFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFile.Click
         ' get file from open dialog and put it in textbox.
         Dim OFD As System.Windows.Forms.OpenFileDialog
-        Dim tmpFile As String
         OFD = New System.Windows.Forms.OpenFileDialog()
         ' On cancel the text box keeps its program.
         If OFD.ShowDialog() <> DialogResult.OK Then Exit Sub
-        tmpFile = OFD.FileName
-        txtProgram.Text = tmpFile
+        txtProgram.Text = OFD.FileName
     End Sub
 
     Public Function PreFilterMessage(ByRef m As System.Windows.Forms.Message) As Boolean Implements System.Windows.Forms.IMessageFilter.PreFilterMessage
@@ -141,11 +139,9 @@ Public Class frmEdit
     Private Sub cmdIcon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdIcon.Click
         ' get file from open dialog and put it in textbox.
         Dim OFD As System.Windows.Forms.OpenFileDialog
-        Dim tmpFile As String
         OFD = New System.Windows.Forms.OpenFileDialog()
         If OFD.ShowDialog() <> DialogResult.OK Then Exit Sub
-        tmpFile = OFD.FileName
-        txtIconFile.Text = tmpFile
+        txtIconFile.Text = OFD.FileName
     End Sub
 
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click

@@ -37,7 +37,6 @@ Public Class frmPrefs
     End Sub
 
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
-        Dim f As New frmMain
         If chkHide.Checked Then
             iBSetRegKey(CurrentUser, "Software\Evleria\iCEBar3\Options", "AutoHide", 1)
         Else

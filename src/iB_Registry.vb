@@ -14,7 +14,7 @@ Module iB_Registry
             Key = Nothing
         Catch ex As Exception
             Key = Nothing
-            iBGetRegKey = Def.ToString
+            iBGetRegKey = Def
         End Try
     End Function
 
@@ -61,15 +61,12 @@ Module iB_Registry
         End Try
     End Function
     Public Function iBDeleteRegKey(ByVal Type As RegistryKey, ByVal SubKey As String) As Boolean
-        Dim Key As RegistryKey
         Try
             ' Removes all child keys too; a missing subkey throws and is reported.
             Type.DeleteSubKeyTree(SubKey)
-            Key = Nothing
             iBDeleteRegKey = True
         Catch ex As Exception
             iBDeleteRegKey = False
-            Key = Nothing
             MsgBox("Error: " & (Type.ToString) & """" & ex.Message & """" & vbLf & vbCr & SubKey, MsgBoxStyle.Critical, "Registry Client::iBDeleteRegKey")
         End Try
     End Function
